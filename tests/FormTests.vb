@@ -3,9 +3,10 @@
 
 Public Class FormTests
 
-    Private Shared Sub Pump(ByVal milliseconds As Integer)
+    ' Runs the form's events for the given time, or until done says so.
+    Friend Shared Sub Pump(ByVal milliseconds As Integer, Optional ByVal done As Func(Of Boolean) = Nothing)
         Dim until As Date = Now.AddMilliseconds(milliseconds)
-        Do While Now < until
+        Do While Now < until AndAlso (done Is Nothing OrElse Not done())
             Application.DoEvents()
             Threading.Thread.Sleep(10)
         Loop
