@@ -14,13 +14,13 @@ Public Class FormTests
 
     <Fact>
     Public Sub SettingsAreRestoredOnLoadAndSavedOnClose()
-        ' The form's own product name: under the test host, Application.ProductName is the caller's.
-        Dim product As String = New frmMain().ProductName
-        SaveSetting(product, "Settings", "Symbols", "AAA BBB")
-        SaveSetting(product, "Settings", "ShouldGetQuote", "True")
-        SaveSetting(product, "Settings", "RefreshRate", "7")
-        Try
-            Using form As New frmMain
+        Using form As New frmMain
+            ' The form's own product name: under the test host, Application.ProductName is the caller's.
+            Dim product As String = form.ProductName
+            SaveSetting(product, "Settings", "Symbols", "AAA BBB")
+            SaveSetting(product, "Settings", "ShouldGetQuote", "True")
+            SaveSetting(product, "Settings", "RefreshRate", "7")
+            Try
                 form.Show()
                 Assert.Equal("AAA BBB", form.txtSymbols.Text)
                 Assert.True(form.chkFetchQuote.Checked)
@@ -33,13 +33,13 @@ Public Class FormTests
                 form.chkFetchQuote.Checked = False
                 form.nudRefreshRate.Value = 30
                 form.Close()
-            End Using
-            Assert.Equal("CCC", GetSetting(product, "Settings", "Symbols"))
-            Assert.Equal("False", GetSetting(product, "Settings", "ShouldGetQuote"))
-            Assert.Equal("30", GetSetting(product, "Settings", "RefreshRate"))
-        Finally
-            DeleteSetting(product, "Settings")
-        End Try
+                Assert.Equal("CCC", GetSetting(product, "Settings", "Symbols"))
+                Assert.Equal("False", GetSetting(product, "Settings", "ShouldGetQuote"))
+                Assert.Equal("30", GetSetting(product, "Settings", "RefreshRate"))
+            Finally
+                DeleteSetting(product, "Settings")
+            End Try
+        End Using
     End Sub
 
     <Fact>

@@ -41,7 +41,7 @@ Public Module QuoteService
             Dim request As New XmlDocument
             request.Load(context.Request.InputStream)
             Dim tickers As String = request.GetElementsByTagName("QuoteTicker", ServiceNamespace)(0).InnerText
-            Dim lines() As String = IO.File.ReadAllLines(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "quotes.txt"))
+            Dim quotes = IO.File.ReadAllLines(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "quotes.txt")).Select(Function(line) line.Split("|"c)).ToArray()
 
             response.ContentType = "text/xml; charset=utf-8"
             Using writer As XmlWriter = XmlWriter.Create(response.OutputStream, New XmlWriterSettings With {.Encoding = New Text.UTF8Encoding(False)})
@@ -50,8 +50,7 @@ Public Module QuoteService
                 writer.WriteStartElement("GetQuotesResponse", ServiceNamespace)
                 writer.WriteStartElement("GetQuotesResult", ServiceNamespace)
                 For Each ticker As String In tickers.Split(New Char() {" "c, ","c}, StringSplitOptions.RemoveEmptyEntries)
-                    For Each line As String In lines
-                        Dim values() As String = line.Split("|"c)
+                    For Each values() As String In quotes
                         If String.Equals(values(1), ticker, StringComparison.OrdinalIgnoreCase) Then
                             writer.WriteStartElement("Quote", ServiceNamespace)
                             For i As Integer = 0 To Fields.Length - 1
