@@ -30,30 +30,35 @@ Public Class frmMain
 
 		objStockWatch = New StockWatch.StockQuotes
 		Me.Update()
-		objQuotes = objStockWatch.GetStockQuotes(Trim(Me.txtSymbols.Text))
-		' An empty result array has an upper bound of -1, so no rows are added.
-		For intLoop = 0 To objQuotes.GetUpperBound(0)
-			objewItem = lvwQuotes.Items.Add(objQuotes(intLoop).StockTicker)
+		Try
+			objQuotes = objStockWatch.GetStockQuotes(Trim(Me.txtSymbols.Text))
+			' An empty result array has an upper bound of -1, so no rows are added.
+			For intLoop = 0 To objQuotes.GetUpperBound(0)
+				objewItem = lvwQuotes.Items.Add(objQuotes(intLoop).StockTicker)
 
-			' Sub-item order must match the column order set up in the designer.
-			objewItem.SubItems.Add(objQuotes(intLoop).CompanyName)
-			objewItem.SubItems.Add(objQuotes(intLoop).StockQuote)
-			objewItem.SubItems.Add(objQuotes(intLoop).OpenPrice)
-			objewItem.SubItems.Add(objQuotes(intLoop).Change)
-			objewItem.SubItems.Add(objQuotes(intLoop).DayHighPrice)
-			objewItem.SubItems.Add(objQuotes(intLoop).DayLowPrice)
-			objewItem.SubItems.Add(objQuotes(intLoop).LastUpdated)
-			objewItem.SubItems.Add(objQuotes(intLoop).MarketCap)
-			objewItem.SubItems.Add(objQuotes(intLoop).Volume)
-			' Drops the last character, so a 7-character range shows 6 characters; an empty string
-			' throws.
-			objewItem.SubItems.Add(objQuotes(intLoop).YearRange.Substring(0, Len(objQuotes(intLoop).YearRange) - 1))
-		Next
+				' Sub-item order must match the column order set up in the designer.
+				objewItem.SubItems.Add(objQuotes(intLoop).CompanyName)
+				objewItem.SubItems.Add(objQuotes(intLoop).StockQuote)
+				objewItem.SubItems.Add(objQuotes(intLoop).OpenPrice)
+				objewItem.SubItems.Add(objQuotes(intLoop).Change)
+				objewItem.SubItems.Add(objQuotes(intLoop).DayHighPrice)
+				objewItem.SubItems.Add(objQuotes(intLoop).DayLowPrice)
+				objewItem.SubItems.Add(objQuotes(intLoop).LastUpdated)
+				objewItem.SubItems.Add(objQuotes(intLoop).MarketCap)
+				objewItem.SubItems.Add(objQuotes(intLoop).Volume)
+				' Drops the last character, so a 7-character range shows 6 characters; an empty or
+				' missing range shows blank.
+				objewItem.SubItems.Add(Strings.Left(objQuotes(intLoop).YearRange, Math.Max(Len(objQuotes(intLoop).YearRange) - 1, 0)))
+			Next
+			Me.StatusBar.Text = ""
+		Catch ex As Exception
+			' An unreachable service or a fault leaves its message in the status bar until the next tick.
+			Me.StatusBar.Text = ex.Message
+		End Try
 
 		objStockWatch = Nothing
 
 		Me.txtSymbols.Enabled = True
-		Me.StatusBar.Text = ""
 	End Sub
 
 	Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
