@@ -17,7 +17,7 @@ Public Class frmMain
 		Dim objStockWatch As StockWatch.StockQuotes
 		Dim objQuotes() As StockWatch.Quote
 		Dim intLoop As Integer
-		Dim objewItem As ListViewItem
+		Dim objNewItem As ListViewItem
 
 		' Blank or all-space input skips the fetch and leaves the previous results in place.
 		If Trim(Me.txtSymbols.Text) = "" Then Return
@@ -34,21 +34,21 @@ Public Class frmMain
 			objQuotes = objStockWatch.GetStockQuotes(Trim(Me.txtSymbols.Text))
 			' An empty result array has an upper bound of -1, so no rows are added.
 			For intLoop = 0 To objQuotes.GetUpperBound(0)
-				objewItem = lvwQuotes.Items.Add(objQuotes(intLoop).StockTicker)
+				objNewItem = lvwQuotes.Items.Add(objQuotes(intLoop).StockTicker)
 
 				' Sub-item order must match the column order set up in the designer.
-				objewItem.SubItems.Add(objQuotes(intLoop).CompanyName)
-				objewItem.SubItems.Add(objQuotes(intLoop).StockQuote)
-				objewItem.SubItems.Add(objQuotes(intLoop).OpenPrice)
-				objewItem.SubItems.Add(objQuotes(intLoop).Change)
-				objewItem.SubItems.Add(objQuotes(intLoop).DayHighPrice)
-				objewItem.SubItems.Add(objQuotes(intLoop).DayLowPrice)
-				objewItem.SubItems.Add(objQuotes(intLoop).LastUpdated)
-				objewItem.SubItems.Add(objQuotes(intLoop).MarketCap)
-				objewItem.SubItems.Add(objQuotes(intLoop).Volume)
+				objNewItem.SubItems.Add(objQuotes(intLoop).CompanyName)
+				objNewItem.SubItems.Add(objQuotes(intLoop).StockQuote)
+				objNewItem.SubItems.Add(objQuotes(intLoop).OpenPrice)
+				objNewItem.SubItems.Add(objQuotes(intLoop).Change)
+				objNewItem.SubItems.Add(objQuotes(intLoop).DayHighPrice)
+				objNewItem.SubItems.Add(objQuotes(intLoop).DayLowPrice)
+				objNewItem.SubItems.Add(objQuotes(intLoop).LastUpdated)
+				objNewItem.SubItems.Add(objQuotes(intLoop).MarketCap)
+				objNewItem.SubItems.Add(objQuotes(intLoop).Volume)
 				' Drops the last character, so a 7-character range shows 6 characters; an empty or
 				' missing range shows blank.
-				objewItem.SubItems.Add(Strings.Left(objQuotes(intLoop).YearRange, Math.Max(Len(objQuotes(intLoop).YearRange) - 1, 0)))
+				objNewItem.SubItems.Add(Strings.Left(objQuotes(intLoop).YearRange, Math.Max(Len(objQuotes(intLoop).YearRange) - 1, 0)))
 			Next
 			Me.StatusBar.Text = ""
 		Catch ex As Exception
